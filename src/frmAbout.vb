@@ -30,9 +30,9 @@ Public Class frmAbout
     End Sub
 
 	Private Sub llPELSANOR_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llPELSANOR.LinkClicked
-        ' Process.Start hands the resource string to the shell, so the default browser opens the
+        ' OpenAddress hands the resource string to the desktop's opener, so the default browser opens the
         ' page.
-        Process.Start(My.Resources.strWebPage)
+        OpenAddress(My.Resources.strWebPage)
 		llPELSANOR.LinkVisited = True
     End Sub
 
@@ -40,7 +40,7 @@ Public Class frmAbout
     ''' Opens the same page as the link, but does not mark the link visited.
     ''' </summary>
     Private Sub pbPELSANOR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbPELSANOR.Click
-        Process.Start(My.Resources.strWebPage)
+        OpenAddress(My.Resources.strWebPage)
     End Sub
 
 End Class

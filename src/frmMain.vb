@@ -372,7 +372,7 @@ Meldung:
     End Sub
 
     Private Sub llFirmwarefile_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llFirmwarefile.LinkClicked
-        Process.Start(My.Resources.strDownloadlink)
+        OpenAddress(My.Resources.strDownloadlink)
         llFirmwarefile.LinkVisited = True
     End Sub
     Private Sub llAbout_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llAbout.LinkClicked
