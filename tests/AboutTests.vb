@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 Imports TelveRel
+Imports Program = TelveRel.My
 
 Public Class AboutTests
     Private ReadOnly opened As String = Path.GetTempFileName()
@@ -23,17 +24,22 @@ Public Class AboutTests
         Return File.ReadAllLines(opened)
     End Function
 
+    ''' <summary>Opens the About box through llAbout.</summary>
+    Private Shared Function OpenAbout(ByVal ui As Ui) As frmAbout
+        Click(ui.Form.llAbout)
+        Application.DoEvents()
+        Return Program.MyProject.Forms.frmAbout
+    End Function
+
     <Fact>
     Public Sub AboutShowsTitleCopyrightAndVersion()
         Ui.Run(Sub(ui)
-                   Click(ui.Form.llAbout)
-                   Dim about = Global.TelveRel.My.MyProject.Forms.frmAbout
-                   Application.DoEvents()
+                   Dim about = OpenAbout(ui)
                    Assert.True(about.Visible)
-                   Assert.Equal(Global.TelveRel.My.Resources.strInfoAbout & " " & ui.Form.progname, about.Text)
-                   Assert.Equal(Global.TelveRel.My.Application.Info.Copyright, about.LabelCopyright.Text)
+                   Assert.Equal(Program.Resources.strInfoAbout & " " & ui.Form.progname, about.Text)
+                   Assert.Equal(Program.Application.Info.Copyright, about.LabelCopyright.Text)
                    Assert.Equal("Version: " & ui.Form.version, about.LabelVersion.Text)
-                   Assert.EndsWith(" " & Global.TelveRel.My.Resources.strLanguage, ui.Form.version)
+                   Assert.EndsWith(" " & Program.Resources.strLanguage, ui.Form.version)
                    Assert.True(ui.Form.llAbout.LinkVisited)
                    about.btnOK.PerformClick()
                    Assert.False(about.Visible)
@@ -43,14 +49,13 @@ Public Class AboutTests
     <Fact>
     Public Sub MakersPageOpensFromTheLinkAndThePicture()
         Ui.Run(Sub(ui)
-                   Click(ui.Form.llAbout)
-                   Dim about = Global.TelveRel.My.MyProject.Forms.frmAbout
+                   Dim about = OpenAbout(ui)
                    Click(about.llPELSANOR)
                    Assert.True(about.llPELSANOR.LinkVisited)
-                   Assert.Equal({Global.TelveRel.My.Resources.strWebPage}, Addresses(1))
+                   Assert.Equal({Program.Resources.strWebPage}, Addresses(1))
                    GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(about.pbPELSANOR, {EventArgs.Empty})
                End Sub)
-        Assert.Equal({Global.TelveRel.My.Resources.strWebPage, Global.TelveRel.My.Resources.strWebPage}, Addresses(2))
+        Assert.Equal({Program.Resources.strWebPage, Program.Resources.strWebPage}, Addresses(2))
     End Sub
 
     <Fact>
@@ -59,6 +64,6 @@ Public Class AboutTests
                    Click(ui.Form.llFirmwarefile)
                    Assert.True(ui.Form.llFirmwarefile.LinkVisited)
                End Sub)
-        Assert.Equal({Global.TelveRel.My.Resources.strDownloadlink}, Addresses(1))
+        Assert.Equal({Program.Resources.strDownloadlink}, Addresses(1))
     End Sub
 End Class

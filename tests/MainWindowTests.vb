@@ -1,6 +1,7 @@
 Imports System.IO.Ports
 Imports System.Reflection
 Imports TelveRel
+Imports Program = TelveRel.My
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -8,8 +9,8 @@ Public Class MainWindowTests
     Private Shared ReadOnly Instruments As String() = {"M14", "M208", "M70", "VM22", "VM23", "VM23A", "VM24", "VM25", "VM30", "VM31", "VM40A/B", "VM40C", "VS1x"}
 
     Public Sub New()
-        Global.TelveRel.My.Settings.Geräteindex = 0
-        Global.TelveRel.My.Settings.ComPortIndex = 0
+        Program.Settings.Geräteindex = 0
+        Program.Settings.ComPortIndex = 0
     End Sub
 
     <Fact>
@@ -33,7 +34,7 @@ Public Class MainWindowTests
                                        ({"VM40A/B", "VM40.hex", "VM40A/B-Firmwarefile|VM40.hex"}),
                                        ({"M208", "M208.hex", "M208-Firmwarefile|M208.hex"})}
                        ui.Choose(choice(0))
-                       Assert.Equal(Global.TelveRel.My.Resources.strInto & choice(0) & ".", ui.Form.lblInstrument.Text)
+                       Assert.Equal(Program.Resources.strInto & choice(0) & ".", ui.Form.lblInstrument.Text)
                        Assert.Equal(choice(1), ui.Form.ofdFirmwarefile.FileName)
                        Assert.Equal(choice(2), ui.Form.ofdFirmwarefile.Filter)
                        Assert.False(ui.Form.btnSend.Enabled)
@@ -57,16 +58,16 @@ Public Class MainWindowTests
     Public Sub ClosingRemembersTheChoicesForTheNextStart()
         Using New StandIn("VM22")
             Ui.Run(Sub(ui) ui.Choose("VM40C", StandIn.Port))
-            Assert.Equal(Array.IndexOf(Instruments, "VM40C"), Global.TelveRel.My.Settings.Geräteindex)
+            Assert.Equal(Array.IndexOf(Instruments, "VM40C"), Program.Settings.Geräteindex)
             Ui.Run(Sub(ui)
                        Assert.Equal("VM40C", ui.Form.cbDevices.SelectedItem)
                        Assert.Equal(StandIn.Port, ui.Form.cbComPorts.SelectedItem)
                    End Sub)
         End Using
-        Global.TelveRel.My.Settings.Geräteindex = Instruments.Length
-        Global.TelveRel.My.Settings.ComPortIndex = 99
+        Program.Settings.Geräteindex = Instruments.Length
+        Program.Settings.ComPortIndex = 99
         Ui.Run(Sub(ui)
-                   Assert.Equal({Global.TelveRel.My.Resources.strNoDevice}, ui.Messages)
+                   Assert.Equal({Program.Resources.strNoDevice}, ui.Messages)
                    Assert.False(ui.Form.btnLoad.Enabled)
                    Assert.Equal(-1, ui.Form.cbComPorts.SelectedIndex)
                End Sub)

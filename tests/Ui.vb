@@ -80,4 +80,10 @@ Friend Class Ui
         File.WriteAllText(target, String.Join(vbCrLf, lines) & vbCrLf)
         Form.btnLoad.PerformClick()
     End Sub
+
+    ''' <summary>Loads the firmware file, then sends it with Send.</summary>
+    Friend Sub Send(ByVal ParamArray lines As String())
+        Load(lines)
+        Form.btnSend.PerformClick()
+    End Sub
 End Class
