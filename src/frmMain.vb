@@ -193,7 +193,7 @@ Public Class frmMain
                 Exit Sub
             Else
                 Dim i As Integer
-                Dim answer As String, erfolgsantwort As String
+                Dim answer As String, erfolgsantwort As String = ""
                 Try
                     ' With no port selected, SelectedItem.ToString throws inside the Try and is
                     ' reported as a port error.
@@ -235,18 +235,18 @@ Public Class frmMain
                     lblWarning.Refresh()
                     starttime = Now
                     dauer = Now - starttime
-                    ' Polls for up to 3 seconds. Any reply ends the wait; a reply without
-                    ' erfolgsmeldung means failure. If nothing arrives, flag keeps its current
-                    ' value.
+                    ' Polls for up to 3 seconds, gathering the reply as it arrives in parts. A reply
+                    ' containing erfolgsmeldung ends the wait; one still without it means failure.
+                    ' If nothing arrives, flag keeps its current value.
                     While dauer.Seconds < 3
                         If com.BytesToRead >= 1 Then
-                            erfolgsantwort = com.ReadExisting
+                            erfolgsantwort &= com.ReadExisting
                             If erfolgsantwort.Contains(erfolgsmeldung) Then
                                 flag = True
                                 Exit While
                             Else
                                 flag = False
-                                Exit While
+                                dauer = Now - starttime
                             End If
                         Else
                             dauer = Now - starttime
@@ -290,7 +290,7 @@ Meldung:
 
                 Dim starttime As Date, dauer As TimeSpan
                 Dim answer As String, lines As String()
-                lines = firmwarecontent.Split(vbCrLf)
+                lines = Split(firmwarecontent, vbCrLf)
                 pbStatus.Maximum = lines.Length - 1
                 Dim i As Integer
                 ' The text after the last line break is not sent.

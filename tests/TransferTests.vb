@@ -15,6 +15,7 @@ Public Class TransferTests
         Using New StandIn("M208")
             Ui.Run(Sub(ui)
                        ui.Choose("M208", StandIn.Port)
+                       ' The stand-in's final "OK" arrives in two reads.
                        ui.Send(Firmware())
                        Assert.Equal({Text.strM208, Text.strUpdateSuccess & vbCrLf & Text.strCloseProg}, ui.Messages)
                        ' The warning and the tray icon are shown and the bar is full.

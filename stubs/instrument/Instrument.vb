@@ -5,7 +5,8 @@
 '   by the program closing the port is dropped;
 ' - a line that is not an Intel HEX record is answered "E1", a record whose checksum does not fit "E2";
 ' - M208 and VM30 take the firmware character by character: they answer only errors, and "OK" a short
-'   pause after the end-of-file record; the other instruments answer every record "OK" or an error;
+'   pause after the end-of-file record, its "O" and "K" a moment apart as a slow line may deliver
+'   them; the other instruments answer every record "OK" or an error;
 ' - VS1x and M14 answer nothing until "#P1410" has arrived.
 ' Usage: mono Instrument.exe INSTRUMENT PORT
 Imports System.Globalization
@@ -69,6 +70,9 @@ Module Instrument
                 If answer = "OK" AndAlso byCharacter Then
                     If received.Substring(7, 2) <> "01" Then Continue For
                     Thread.Sleep(300)
+                    write(master, Encoding.ASCII.GetBytes("O"), New IntPtr(1))
+                    Thread.Sleep(100)
+                    answer = "K"
                 End If
                 Dim bytes As Byte() = Encoding.ASCII.GetBytes(answer)
                 write(master, bytes, New IntPtr(bytes.Length))
