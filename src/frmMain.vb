@@ -176,9 +176,7 @@ Public Class frmMain
         btnSend.Enabled = True
     End Sub
     Private Sub btnSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSend.Click
-        Dim result As New DialogResult
-        result = MessageBox.Show(updatemeldung, progname, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
-        If result = Windows.Forms.DialogResult.Yes Then
+        If MessageBox.Show(updatemeldung, progname, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
             lblWarning.Visible = True
             llAbout.Visible = False
             llFirmwarefile.Visible = False
