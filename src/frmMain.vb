@@ -293,7 +293,7 @@ Meldung:
                 Dim i As Integer
                 ' The text after the last line break is not sent.
                 For i = 0 To lines.Length - 2
-                    z = i
+                    zeilenindex = i
                     com.Write(lines(i) & vbCrLf)
                     starttime = Now
                     While com.BytesToRead = 0
@@ -350,7 +350,7 @@ Meldung:
     ''' <summary>
     ''' Holds the index of the line last written by VM2xUpdate.
     ''' </summary>
-    Dim z As Integer
+    Dim zeilenindex As Integer
     ''' <summary>
     ''' Sends "#P1410" with a line feed at the common line settings. It keeps the port open one more
     ''' second before closing it. Any error is swallowed, so the update goes on regardless.
