@@ -30,8 +30,8 @@ Public Class frmAbout
     End Sub
 
 	Private Sub llPELSANOR_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llPELSANOR.LinkClicked
-        ' OpenAddress hands the resource string to the desktop's opener, so the default browser opens the
-        ' page.
+        ' OpenAddress hands the resource string to the desktop's opener, so the default browser opens
+        ' the page.
         OpenAddress(My.Resources.strWebPage)
 		llPELSANOR.LinkVisited = True
     End Sub
